@@ -4,7 +4,8 @@
 ''' </summary>
 Public Class ReceiptTests
 
-    Private Shared ReadOnly PortalUrl As String = "http://127.0.0.1:" & FreePort() & "/"
+    Private Shared ReadOnly PortalPort As Integer = FreePort()
+    Private Shared ReadOnly PortalUrl As String = "http://127.0.0.1:" & PortalPort & "/"
     Private Shared ReadOnly Store As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
 
     ''' <summary>The card number box just before ENTER.</summary>
@@ -14,11 +15,11 @@ Public Class ReceiptTests
     Private DialogOpened As Boolean
 
     Shared Sub New()
-        Dim Thread As New Thread(Sub() Portal.Main({New Uri(PortalUrl).Port.ToString(), Store})) With {.IsBackground = True}
+        Dim Thread As New Thread(Sub() Portal.Main({PortalPort.ToString(), Store})) With {.IsBackground = True}
         Thread.Start()
         For Attempt As Integer = 1 To 50
             Try
-                Using Client As New TcpClient("127.0.0.1", New Uri(PortalUrl).Port)
+                Using Client As New TcpClient("127.0.0.1", PortalPort)
                 End Using
                 Exit For
             Catch ex As SocketException
