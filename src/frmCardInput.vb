@@ -416,6 +416,8 @@ Friend Class FrmCardInput
             Dim reader As StreamReader
             reader = New StreamReader(S2.GetResponseStream)
             BelegXML = reader.ReadToEnd
+            reader.Close()
+            S2.Close()
             ' The server must answer with a bare number such as "200". Only then does this return
             ' True, and the number is converted into StatusCode.
             If IsNumeric(BelegXML) Then
@@ -455,17 +457,20 @@ Friend Class FrmCardInput
     End Sub
 
     ''' <summary>
-    ''' KeyPreview is on, so the form sees these keys before the text box. Escape also runs
-    ''' ProcessHandling: with text present it submits like Enter, and with an empty box it cancels.
+    ''' KeyPreview is on, so the form sees these keys before the text box. Enter runs
+    ''' ProcessHandling and Escape cancels; once the result is shown, both wait for the timer.
     ''' </summary>
     Private Sub FrmCardInput_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+
+        If Not Me.Panel_Input.Visible Then Return
 
         If e.KeyCode = Keys.Enter Then
             e.Handled = True
             ProcessHandling()
         ElseIf e.KeyCode = Keys.Escape Then
             e.Handled = True
-            ProcessHandling()
+            DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Close()
         End If
 
     End Sub

@@ -54,9 +54,10 @@ Public Class ReceiptTests
 
     ''' <summary>
     ''' Calls SendData. In the dialog that opens, presses the keypad button of each key (digits,
-    ''' "-" and "C"), then ENTER. A message box that opens instead is closed.
+    ''' "-" and "C"), then ENTER, or the Escape key instead. Again presses Enter and Escape once more
+    ''' while the answer is shown. A message box that opens instead is closed.
     ''' </summary>
-    Private Function Send(Receipt As Receipt, Keys As String) As Boolean
+    Private Function Send(Receipt As Receipt, Keys As String, Optional Escape As Boolean = False, Optional Again As Boolean = False) As Boolean
         Dim Timer As New Windows.Forms.Timer With {.Interval = 300}
         AddHandler Timer.Tick,
             Sub()
@@ -73,12 +74,14 @@ Public Class ReceiptTests
                                 Dialog.Panel_Input.Controls.OfType(Of Button).First(Function(b) b.Text = Text).PerformClick()
                                 Application.DoEvents()
                             End Sub
+                Dim Release = Sub(Key As Windows.Forms.Keys) GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {New KeyEventArgs(Key)})
                 For Each Key As Char In Keys
                     Press(Key)
                 Next
                 Typed = Dialog.CardNumber.Text
-                Press("ENTER")
+                If Escape Then Release(Windows.Forms.Keys.Escape) Else Press("ENTER")
                 Shown = Dialog.LblResult_Info.Text
+                If Again Then Release(Windows.Forms.Keys.Enter) : Release(Windows.Forms.Keys.Escape)
             End Sub
         Timer.Start()
         Return Receipt.SendData()
@@ -108,6 +111,10 @@ Public Class ReceiptTests
         Assert.Equal({"Vollkornbrot", "Kaffee"}, Stored.SelectNodes("/Receipt/ArtikelItems/ArtikelItem/ArtikelName").Cast(Of XmlNode).Select(Function(n) n.InnerText))
         Assert.Equal("MwSt 19 %", Stored.SelectSingleNode("/Receipt/TaxItems/TaxItem/SteuerText").InnerText)
         Assert.Equal(11.9.ToString(), Stored.SelectSingleNode("/Receipt/TaxItems/TaxItem/GesamtBrutto").InnerText)
+
+        ' Keys pressed while the answer is shown change nothing.
+        Assert.True(Send(NewReceipt(PortalUrl), "123456-7890", Again:=True))
+        Assert.Equal(2, Directory.GetFiles(Path.Combine(Store, "123456-7890")).Length)
     End Sub
 
     <Fact>
@@ -140,6 +147,10 @@ Public Class ReceiptTests
         Assert.False(Send(NewReceipt("http://127.0.0.1:" & CType(Listener.LocalEndpoint, IPEndPoint).Port & "/"), ""))
         Assert.False(Listener.Pending())
         Listener.Stop()
+
+        Assert.False(Send(NewReceipt(PortalUrl), "4711-0815", Escape:=True))
+        Assert.Equal("4711-0815", Typed)
+        Assert.False(Directory.Exists(Path.Combine(Store, "4711-0815")))
     End Sub
 
     <Fact>
