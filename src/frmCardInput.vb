@@ -377,51 +377,51 @@ Friend Class FrmCardInput
 
     Private Function ConnectToServer() As Boolean
 
-        Dim BelegXML As String = ""
+        Dim ResponseText As String = ""
 
         Try
-            Dim sl As String = "AccountID=" & WebUtility.UrlEncode(Account_LoginName) &
+            Dim PostData As String = "AccountID=" & WebUtility.UrlEncode(Account_LoginName) &
                                   "&AccountPWD=" & WebUtility.UrlEncode(Account_LoginPWD) &
                                   "&AccountVertrag=" & WebUtility.UrlEncode(Account_Vertrag) &
                                   "&UserCardNumber=" & WebUtility.UrlEncode(Me.CardNumber.Text) &
                                   "&XMLData=" & _
                                   WebUtility.UrlEncode(m_XmlDocument.InnerXml.Replace("&amp;", "##amp##").Replace("'", ""))
             Dim CurrentEncoding As New System.Text.UTF8Encoding()
-            Dim b = CurrentEncoding.GetBytes(sl)
+            Dim PostBytes = CurrentEncoding.GetBytes(PostData)
 
-            Dim s As HttpWebRequest
-            s = WebRequest.Create(Account_SoapUrl)
-            s.Method = "POST"
+            Dim Request As HttpWebRequest
+            Request = WebRequest.Create(Account_SoapUrl)
+            Request.Method = "POST"
 
             ' The connection is closed after this single request.
-            s.KeepAlive = False
-            s.ContentType = "application/x-www-form-urlencoded"
+            Request.KeepAlive = False
+            Request.ContentType = "application/x-www-form-urlencoded"
             ' ContentLength is taken from the encoded byte array. The request stream must get
             ' exactly that many bytes.
-            s.ContentLength = b.Length
+            Request.ContentLength = PostBytes.Length
 
-            Dim g As System.IO.Stream
-            g = s.GetRequestStream()
-            g.Write(b, 0, b.Length)
+            Dim RequestStream As System.IO.Stream
+            RequestStream = Request.GetRequestStream()
+            RequestStream.Write(PostBytes, 0, PostBytes.Length)
             ' The body stream is closed before GetResponse so the request is complete when the
             ' response is read.
-            g.Close()
+            RequestStream.Close()
 
 
-            Dim S2 As HttpWebResponse
+            Dim Response As HttpWebResponse
             ' GetResponse throws a WebException for HTTP error statuses, so those land in the
             ' Catch block and never produce a server code.
-            S2 = s.GetResponse
+            Response = Request.GetResponse
 
             Dim reader As StreamReader
-            reader = New StreamReader(S2.GetResponseStream)
-            BelegXML = reader.ReadToEnd
+            reader = New StreamReader(Response.GetResponseStream)
+            ResponseText = reader.ReadToEnd
             reader.Close()
-            S2.Close()
+            Response.Close()
             ' The server must answer with a bare number such as "200". Only then does this return
             ' True, and the number is converted into StatusCode.
-            If IsNumeric(BelegXML) Then
-                StatusCode = BelegXML
+            If IsNumeric(ResponseText) Then
+                StatusCode = ResponseText
                 Return True
             Else
                 ' 201 marks a reply that is not a number. It sits apart from the server codes 200
